@@ -112,6 +112,7 @@ Public Class Main
         Button1.Text = "Start again"
         win = False
         RecordPointer = 0
+        First = IIf(RadioButton1.Checked, "C", "P")
         For i = 0 To 14
             For j = 0 To 14
                 Table(i, j) = "N"
@@ -304,7 +305,6 @@ Public Class Main
         checkwin()
     End Sub
     Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged
-        First = "C"
         ' This handler runs when either radio button is chosen, because choosing the other one
         ' unchecks this one.
         If win = False Then
