@@ -289,12 +289,12 @@ Public Class Main
                 Next
             End If
         Next
-        ' Sums are never negative, so the first cell scanned beats -5000; the strict > keeps the
-        ' earliest cell in column-then-row order on ties.
+        ' Only empty cells count. Sums are never negative, so the first empty cell scanned beats
+        ' -5000; the strict > keeps the earliest cell in column-then-row order on ties.
         maxscore = -5000
         For i = 0 To 14
             For j = 0 To 14
-                If cscore(i, j) + pscore(i, j) > maxscore Then
+                If Table(i, j) = "N" And cscore(i, j) + pscore(i, j) > maxscore Then
                     maxscore = cscore(i, j) + pscore(i, j)
                     x = i
                     y = j

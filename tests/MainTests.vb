@@ -147,15 +147,20 @@ Public Class MainTests
     End Sub
 
     <Fact>
-    Public Sub NoOpenLineLeftIsADraw()
+    Public Sub WithNoScoringCellTheComputerTakesAnEmptyOneAndNoOpenLineLeftIsADraw()
         f.Button1.PerformClick()
         For k = 0 To 571
             f.pflag(k) = False
             f.cflag(k) = False
         Next
-        Assert.StartsWith("Draw|End with draw", Answer("OK", Sub() ClickCell(0, 0)))
+        f.cflag(5) = True
+        ClickCell(0, 0)
+        Assert.Equal("W"c, f.Table(0, 0))
+        Assert.Equal(2, Count("B"))
+        f.cflag(5) = False
+        Assert.StartsWith("Draw|End with draw", Answer("OK", Sub() ClickCell(14, 14)))
         Assert.True(f.win)
-        Assert.Equal(1, Count("B"))
+        Assert.Equal(2, Count("B"))
     End Sub
 
     <Fact>
