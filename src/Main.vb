@@ -92,11 +92,11 @@ Public Class Main
     End Sub
     Private Sub Positions_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         If playing And win = False Then
-            Dim GetString As String = CType(sender, PictureBox).Name
+            Dim cellname As String = CType(sender, PictureBox).Name
             ' Cleared before placing, so a second click is ignored until the computer's reply sets
             ' it back in PlaceOn.
             playing = False
-            PlaceOn(Mid(GetString, 9, 1), Mid(GetString, 10, 1), "W")
+            PlaceOn(Mid(cellname, 9, 1), Mid(cellname, 10, 1), "W")
         End If
     End Sub
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
